@@ -11,7 +11,8 @@ Public Class UpdateTests
     Implements IDisposable
 
     Private ReadOnly Etc As String = NewWindowsFolder() & "/system32/drivers/etc/"
-    Private ReadOnly Served As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName()) & "/renlanix-files/EslaMx7/BlockBadv2/"
+    Private ReadOnly Data As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+    Private ReadOnly Served As String = Data & "/renlanix-files/EslaMx7/BlockBadv2/"
     Private ReadOnly Server As Process
     Private ReadOnly Messages As New List(Of String)
     Private Form As frmMain
@@ -22,8 +23,7 @@ Public Class UpdateTests
         probe.Start()
         Dim port As Integer = CType(probe.LocalEndpoint, IPEndPoint).Port
         probe.Stop()
-        Dim root As String = Served.Substring(0, Served.IndexOf("/renlanix-files/"))
-        Dim start As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UpdateServer.exe") & """ " & port & " """ & root & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Dim start As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "UpdateServer.exe") & """ " & port & " """ & Data & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
         Server = Process.Start(start)
         Server.StandardOutput.ReadLine()
         WebRequest.DefaultWebProxy = New WebProxy("http://127.0.0.1:" & port)
@@ -45,6 +45,7 @@ Public Class UpdateTests
     End Sub
 
     ' Opens frmMain, clicks Check For Updates and answers each message box, in turn, with the button given.
+    ' Mono's message box is a MessageBoxForm that keeps its text in msgbox_text.
     Private Sub CheckForUpdates(ParamArray answers() As String)
         Form = New frmMain()
         Form.Show()
