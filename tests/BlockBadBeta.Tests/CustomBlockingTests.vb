@@ -7,11 +7,6 @@ Public Class CustomBlockingTests
     Private ReadOnly Etc As String = Root & "/system32/drivers/etc/"
     Private Shared ReadOnly NL As String = Environment.NewLine
 
-    ' One site's lines in Hosts, as frmMain writes them.
-    Private Shared Function Entry(site As String) As String
-        Return vbNewLine & "127.0.0.1        " & site & NL
-    End Function
-
     Private Function OpenWith(ParamArray sites() As String) As frmMain
         File.WriteAllLines(Etc & "BB.UserSites.txt", sites)
         Dim form As New frmMain()

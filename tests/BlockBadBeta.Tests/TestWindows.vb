@@ -13,6 +13,11 @@ Module TestWindows
         Return root
     End Function
 
+    ' One site's lines in Hosts, as frmMain writes them.
+    Function Entry(site As String) As String
+        Return vbNewLine & "127.0.0.1        " & site & Environment.NewLine
+    End Function
+
     Function Run(program As String, arguments As String) As String
         Dim start As New ProcessStartInfo(program, arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True}
         Using p As Process = Process.Start(start)

@@ -79,7 +79,7 @@ Public Class UpdateTests
         Assert.Equal({"There Is A New Version Of Block Bad Database !" & vbNewLine & " Do You Want To Update It ? " & vbNewLine &
                       " Your Database Version : 0" & vbNewLine & " Online Version : 3", " Database Updated Successful ! "}, Messages)
         Assert.Equal(Database, File.ReadAllText(Etc & "HostsFile.txt"))
-        Assert.Equal(Database & vbNewLine & "127.0.0.1        a.example" & Environment.NewLine, File.ReadAllText(Etc & "Hosts"))
+        Assert.Equal(Database & Entry("a.example"), File.ReadAllText(Etc & "Hosts"))
         Assert.Equal("Your Database Version : 3", Form.lblYDV.Text)
         Assert.Equal("Online Database Version : 3", Form.lblODV.Text)
         Using restarted As New frmMain()
