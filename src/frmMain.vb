@@ -61,7 +61,7 @@ Public Class frmMain
     'CUSTOM BLOCK, BLOCK SPECIFIED SITES ON THE USER'S HOST FILE (ADDING)
     Private Sub btnAddToList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAddToList.Click
         On Error Resume Next
-
+        If Not File.Exists(WinPath & "\system32\drivers\etc\HostsFile.txt") Then FileCopy(WinPath & "\system32\drivers\etc\Hosts", WinPath & "\system32\drivers\etc\HostsFile.txt")
         Kill(WinPath & "\system32\drivers\etc\Hosts")
         lbSitesList.Items.Add(txtSiteName.Text)
         lbSitesList.SelectedIndex = lbSitesList.Items.Count - 1
@@ -90,6 +90,7 @@ Public Class frmMain
     Private Sub btnRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRemove.Click
 
         On Error Resume Next
+        If Not File.Exists(WinPath & "\system32\drivers\etc\HostsFile.txt") Then FileCopy(WinPath & "\system32\drivers\etc\Hosts", WinPath & "\system32\drivers\etc\HostsFile.txt")
         Kill(WinPath & "\system32\drivers\etc\Hosts")
         lbSitesList.Items.Remove(lbSitesList.SelectedItem)
 
@@ -113,6 +114,7 @@ Public Class frmMain
 
     ' CHECKING FOR UPDATES [THE HOSTS FILE UPDATE] -- STEP 1
     Private Sub lblCFU_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblCFU.LinkClicked
+        If bwUpdateHosts.IsBusy OrElse bwUP2.IsBusy Then Exit Sub
         If My.Computer.Network.IsAvailable = True Then
 
 
@@ -142,6 +144,11 @@ Public Class frmMain
     Private Sub bwUpdateHosts_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bwUpdateHosts.RunWorkerCompleted
         tim1.Enabled = False
         pbUpdate.Value = 100
+        If e.Error IsNot Nothing Then
+            pbUpdate.Value = 0
+            MsgBox("Check Your Internet Connection !", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "WelteNix Block Bad")
+            Exit Sub
+        End If
 
         'Comparing The User's Database Version & The Website Version (Wrote in the website) .
         '"Your Current Version", "Host Version"
@@ -154,7 +161,7 @@ Public Class frmMain
         SaveSetting("WelteNix", "BlockBadv2", "OnlineDatabaseVersion", OnlineDBMAIN)
         'STEP 2
         ' Comparing VERSIONS 
-        If OnlineDBMAIN > YDBV Then
+        If Val(OnlineDBMAIN) > Val(YDBV) Then
             If MsgBox("There Is A New Version Of Block Bad Database !" & vbNewLine & " Do You Want To Update It ? " & vbNewLine & " Your Database Version : " & YDBV & vbNewLine & " Online Version : " & OnlineDBMAIN, MsgBoxStyle.Question + MsgBoxStyle.YesNo, " New Update ! ") = MsgBoxResult.Yes Then
 
                 pbUpdate.Value = 0
@@ -218,7 +225,7 @@ Public Class frmMain
         ' DOWNLOADING THE HOSTS FILE
         ' FROM MY SERVER
 
-        My.Computer.Network.DownloadFile("http://efhamcomputer.example/renlanix-files/EslaMx7/BlockBadv2/HostsFile.zip", WinPath & "\system32\drivers\etc\HostsFile.txt", "", "", False, 300000, True)
+        My.Computer.Network.DownloadFile("http://efhamcomputer.example/renlanix-files/EslaMx7/BlockBadv2/HostsFile.zip", WinPath & "\system32\drivers\etc\HostsFile.new", "", "", False, 300000, True)
 
     End Sub
 
@@ -227,22 +234,29 @@ Public Class frmMain
 
         tim1.Enabled = False
         pbUpdate.Value = 100
+        If e.Error IsNot Nothing Then
+            pbUpdate.Value = 0
+            MsgBox("Check Your Internet Connection !", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "WelteNix Block Bad")
+            Exit Sub
+        End If
 
         ' Final Step 
 
-
+        FileCopy(WinPath & "\system32\drivers\etc\HostsFile.new", WinPath & "\system32\drivers\etc\HostsFile.txt")
         Kill(WinPath & "\system32\drivers\etc\Hosts")
 
         FileCopy(WinPath & "\system32\drivers\etc\HostsFile.txt", WinPath & "\system32\drivers\etc\Hosts")
 
 
         Dim SW As New StreamWriter(WinPath & "\system32\drivers\etc\Hosts", True)
-        Dim Sr As New StreamReader(WinPath & "\system32\drivers\etc\BB.UserSites.txt")
-        Do While Sr.Peek <> -1
+        If File.Exists(WinPath & "\system32\drivers\etc\BB.UserSites.txt") Then
+            Dim Sr As New StreamReader(WinPath & "\system32\drivers\etc\BB.UserSites.txt")
+            Do While Sr.Peek <> -1
 
-            SW.WriteLine(vbNewLine & "127.0.0.1        " & Sr.ReadLine)
-        Loop
-        Sr.Close()
+                SW.WriteLine(vbNewLine & "127.0.0.1        " & Sr.ReadLine)
+            Loop
+            Sr.Close()
+        End If
         SW.Close()
 
 
@@ -302,9 +316,9 @@ Public Class frmMain
     Private Sub btnReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReport.Click
 
 
-        Web.Navigate("http://efhamcomputer.example/sendmail.php?mail=reports@mail.example&subject= Reported Site " & Date.Now & "&body=" + txtSiteName.Text _
+        Web.Navigate("http://efhamcomputer.example/sendmail.php?mail=reports@mail.example&subject= Reported Site " & Uri.EscapeDataString(Date.Now) & "&body=" + Uri.EscapeDataString(txtSiteName.Text _
                      + "  |  " + My.User.Name _
-                     + "  |  " + My.Computer.Info.OSFullName)
+                     + "  |  " + My.Computer.Info.OSFullName))
 
     End Sub
     Private Sub lbSitesList_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbSitesList.SelectedIndexChanged

@@ -16,6 +16,7 @@ Public Class UpdateTests
     Private ReadOnly Server As Process
     Private ReadOnly Messages As New List(Of String)
     Private Form As frmMain
+    Private Clicks As Integer = 1
     Private Const Database As String = "127.0.0.1 ads.example" & vbCrLf & "127.0.0.1 tracker.example" & vbCrLf
 
     Public Sub New()
@@ -44,7 +45,7 @@ Public Class UpdateTests
         File.WriteAllText(Served & "HostsFile.zip", Database)
     End Sub
 
-    ' Opens frmMain, clicks Check For Updates and answers each message box, in turn, with the button given.
+    ' Opens frmMain, clicks Check For Updates (Clicks times) and answers each message box, in turn, with the button given.
     ' Mono's message box is a MessageBoxForm that keeps its text in msgbox_text.
     Private Sub CheckForUpdates(ParamArray answers() As String)
         Form = New frmMain()
@@ -62,7 +63,9 @@ Public Class UpdateTests
                     box.Controls.OfType(Of Button)().First(Function(b) b.Text = answer).PerformClick()
                 End Sub
             timer.Start()
-            GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Form.lblCFU, {New LinkLabelLinkClickedEventArgs(Form.lblCFU.Links(0))})
+            For click As Integer = 1 To Clicks
+                GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Form.lblCFU, {New LinkLabelLinkClickedEventArgs(Form.lblCFU.Links(0))})
+            Next
             Dim deadline As Date = Now.AddSeconds(60)
             Do While pending.Count > 0 AndAlso Now < deadline
                 Application.DoEvents()
@@ -89,23 +92,52 @@ Public Class UpdateTests
     End Sub
 
     <Fact>
-    Public Sub NewerDatabase_AnsweredNo_ChangesNothing()
+    Public Sub NewerDatabase_WithNoSavedSites_RebuildsHosts()
+        File.Delete(Etc & "BB.UserSites.txt")
         Serve("0", "3", "2")
+        CheckForUpdates("Yes", "OK")
+        Assert.Equal(" Database Updated Successful ! ", Messages(1))
+        Assert.Equal(Database, File.ReadAllText(Etc & "Hosts"))
+    End Sub
+
+    ' Versions compare as numbers: 10 is newer than 9.
+    <Fact>
+    Public Sub NewerDatabase_AnsweredNo_ChangesNothing()
+        Serve("9", "10", "2")
         CheckForUpdates("No")
         Assert.Equal("127.0.0.1 localhost" & vbLf, File.ReadAllText(Etc & "Hosts"))
         Assert.False(File.Exists(Etc & "HostsFile.txt"))
-        Assert.Equal("0", GetSetting("WelteNix", "BlockBadv2", "LocalDatabaseVersion"))
-        Assert.Equal("Your Database Version : 0", Form.lblYDV.Text)
+        Assert.Equal("9", GetSetting("WelteNix", "BlockBadv2", "LocalDatabaseVersion"))
+        Assert.Equal("Your Database Version : 9", Form.lblYDV.Text)
         Assert.Equal("Online Database Version : ?", Form.lblODV.Text)
         Assert.Equal(0, Form.pbUpdate.Value)
     End Sub
 
     <Fact>
-    Public Sub SameVersion_SaysItIsUpdated()
+    Public Sub SameVersion_ClickedTwice_SaysItIsUpdatedOnce()
         Serve("3", "3", "2")
+        Clicks = 2
         CheckForUpdates("OK")
         Assert.Equal({"Your Version Is Already Updated !"}, Messages)
         Assert.Equal("Online Database Version : 3", Form.lblODV.Text)
+        Assert.Equal(0, Form.pbUpdate.Value)
+    End Sub
+
+    ' A failed download of the database, then of the version files, stops the update and changes nothing.
+    <Fact>
+    Public Sub FailedDownloads_SayCheckYourInternetConnection()
+        File.WriteAllText(Etc & "HostsFile.txt", "0.0.0.0 old.example")
+        Serve("0", "3", "2")
+        File.Delete(Served & "HostsFile.zip")
+        CheckForUpdates("Yes", "OK")
+        Assert.Equal("Check Your Internet Connection !", Messages(1))
+        Assert.Equal("127.0.0.1 localhost" & vbLf, File.ReadAllText(Etc & "Hosts"))
+        Assert.Equal("0.0.0.0 old.example", File.ReadAllText(Etc & "HostsFile.txt"))
+        Assert.Equal("0", GetSetting("WelteNix", "BlockBadv2", "LocalDatabaseVersion"))
+        File.Delete(Served & "HostsVersion.txt")
+        Form.Dispose()
+        CheckForUpdates("OK")
+        Assert.Equal("Check Your Internet Connection !", Messages(2))
         Assert.Equal(0, Form.pbUpdate.Value)
     End Sub
 
