@@ -1,6 +1,7 @@
 ' Stand-in for the maker's update server (efhamcomputer.example), which can't be had here. Block Bad reaches
 ' it as an HTTP proxy (http_proxy): each "GET http://efhamcomputer.example/<path> HTTP/1.x" is answered with
 ' the bytes of the file at <path> under the folder given, 404 where there is none.
+' Each connection is closed after its answer (Mono keeps a proxy's connection unless Proxy-Connection says close).
 ' Usage: mono UpdateServer.exe <port> <folder>   (listens on 127.0.0.1 only)
 Imports System.IO
 Imports System.Net
@@ -25,7 +26,7 @@ Module Program
                 Dim found As Boolean = File.Exists(served)
                 Dim body As Byte() = If(found, File.ReadAllBytes(served), Encoding.ASCII.GetBytes("Not Found"))
                 Dim head As Byte() = Encoding.ASCII.GetBytes(If(found, "HTTP/1.1 200 OK", "HTTP/1.1 404 Not Found") & vbCrLf &
-                    "Content-Length: " & body.Length & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
+                    "Content-Length: " & body.Length & vbCrLf & "Connection: close" & vbCrLf & "Proxy-Connection: close" & vbCrLf & vbCrLf)
                 stream.Write(head, 0, head.Length)
                 stream.Write(body, 0, body.Length)
             End Using
