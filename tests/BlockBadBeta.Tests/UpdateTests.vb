@@ -32,8 +32,8 @@ Public Class UpdateTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Form.Dispose()
         Server.Kill()
+        Form?.Dispose()
     End Sub
 
     Private Sub Serve(localVersion As String, hostsVersion As String, onlineVersion As String)
