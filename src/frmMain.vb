@@ -197,13 +197,13 @@ Public Class frmMain
 
                 '' Downloading The Link
                 ' DownloadLink.txt is a txt file that contains a link.. After reading it, it starts the webpage downlaod
-                Dim BEHA As String
+                Dim DownloadLink As String
 
                 FileOpen(23, WinPath & "\system32\drivers\etc\DownloadLink.txt", OpenMode.Input, OpenAccess.Read)
-                BEHA = LineInput(23)
+                DownloadLink = LineInput(23)
                 FileClose(23)
                 Dim DownloadUri As Uri = Nothing
-                If Uri.TryCreate(BEHA.Trim(), UriKind.Absolute, DownloadUri) AndAlso _
+                If Uri.TryCreate(DownloadLink.Trim(), UriKind.Absolute, DownloadUri) AndAlso _
                     (DownloadUri.Scheme = Uri.UriSchemeHttp OrElse DownloadUri.Scheme = Uri.UriSchemeHttps) Then
                     Process.Start(DownloadUri.AbsoluteUri)
                 End If
