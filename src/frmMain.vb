@@ -16,9 +16,6 @@ Public Class frmMain
     ' CONVERSION OF TIME (delay FUNCTION, to be called when needed)
     '
     ''''''''''''''''''''''''''''''''''''''''''''''''''
-    ' VARIABLES
-
-    Dim Xx As Object
     '''''''''''''''''''''''''''''''''''''''''''''''''''
     Private Sub Delay(ByVal dblSecs As Double)
         Const OneSec As Double = 1.0# / (1440.0# * 60.0#)
